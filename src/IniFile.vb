@@ -6,10 +6,10 @@ Module IniFile
     'iniファイルを扱う関数の宣言
     Public Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" _
         Alias "WritePrivateProfileStringA" ( _
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpAppName As String, _
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpKeyName As String, _
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpString As String, _
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpFileName As String) As Integer
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpAppName As String, _
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, _
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
 
     ''' <summary>
