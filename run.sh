@@ -8,9 +8,15 @@ top=$PWD
 mkdir -p stubs/lib
 gcc -shared -fPIC -O2 -Wall -o stubs/lib/libkernel32.so stubs/kernel32/kernel32.c
 dotnet build src/Uploadadi.vbproj -nologo -v q
+dotnet build stubs/mono-webkit/mono-webkit.csproj -nologo -v q -o stubs/lib
+dotnet build stubs/sites/Sites.vbproj -nologo -v q -o stubs/lib
 
 export MONO_IOMAP=all
 export LD_PRELOAD="$top/stubs/lib/libkernel32.so"
+# Mono's WebBrowser control loads the stand-in engine (mono-webkit, found on MONO_PATH), which
+# fetches the two sites from the site stand-in.
+export MONO_BROWSER_ENGINE=webkit MONO_PATH="$top/stubs/lib"
+export WEBKIT_STUB_SITES="https://hrdlog.net=http://127.0.0.1:8790/hrdlog;https://www.eqsl.cc=http://127.0.0.1:8790/eqsl"
 
 if [ -z "${DISPLAY:-}" ]; then
     export DISPLAY=:57
@@ -23,6 +29,12 @@ fi
 
 case "${1:-start}" in
     test) dotnet test tests/Upload_adi.Tests.vbproj -nologo ;;
-    start) cd src/bin/Debug/net48 && mono Upload_adi.exe ;;
+    start)
+        # The accounts of the example settings in README.md.
+        mono stubs/lib/Sites.exe 8790 "$top/stubs/lib/uploads" hrdlog=AB1CDE:hrdpass \
+            eqsl=JA1XYZ:pass1 eqsl=JA2ABC:pass2 eqsl=JA3QRP:pass3 &
+        sites=$!
+        trap 'kill $sites' EXIT
+        cd src/bin/Debug/net48 && mono Upload_adi.exe ;;
     *) echo "usage: bash run.sh [start|test]" >&2; exit 2 ;;
 esac
