@@ -7,12 +7,15 @@ top=$PWD
 
 mkdir -p stubs/lib
 gcc -shared -fPIC -O2 -Wall -o stubs/lib/libkernel32.so stubs/kernel32/kernel32.c
+gcc -shared -fPIC -O2 -Wall -o stubs/lib/libuser32.so stubs/user32/user32.c -lX11
 dotnet build src/Uploadadi.vbproj -nologo -v q
 dotnet build stubs/mono-webkit/mono-webkit.csproj -nologo -v q -o stubs/lib
 dotnet build stubs/sites/Sites.vbproj -nologo -v q -o stubs/lib
 
 export MONO_IOMAP=all
 export LD_PRELOAD="$top/stubs/lib/libkernel32.so"
+# Mono finds libuser32.so for "user32" here.
+export LD_LIBRARY_PATH="$top/stubs/lib${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 # Mono's WebBrowser control loads the stand-in engine (mono-webkit, found on MONO_PATH), which
 # fetches the two sites from the site stand-in.
 export MONO_BROWSER_ENGINE=webkit MONO_PATH="$top/stubs/lib"
@@ -28,7 +31,7 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 
 case "${1:-start}" in
-    test) dotnet test tests/Upload_adi.Tests.vbproj -nologo ;;
+    test) dotnet test tests/Upload_adi.Tests.vbproj -nologo "${@:2}" ;;
     start)
         # The accounts of the example settings in README.md.
         mono stubs/lib/Sites.exe 8790 "$top/stubs/lib/uploads" hrdlog=AB1CDE:hrdpass \

@@ -45,8 +45,8 @@ Module Module1
     Public Declare Sub Sleep Lib "kernel32" (ByVal milliseconds As Long)
 
     Public Declare Function FindWindowA Lib "user32" _
-        (ByVal cnm As String, _
-         ByVal cap As String) As Long
+        (<MarshalAs(UnmanagedType.LPStr)> ByVal cnm As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal cap As String) As Long
     Public Declare Function FindWindowW Lib "user32" _
         (ByVal cnm As String, _
          ByVal cap As String) As Long

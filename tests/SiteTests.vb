@@ -5,10 +5,11 @@
 Public Class SiteTests
 
     Private Const Port As Integer = 8791
+    Friend Shared ReadOnly Store As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private Shared ReadOnly Started As Boolean = StartSites()
 
     Private Shared Function StartSites() As Boolean
-        Sites.Start(Port, Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()),
+        Sites.Start(Port, Store,
                     {"hrdlog=AB1CDE:hrdpass", "eqsl=JA1XYZ:pass1", "eqsl=JA2ABC:pass2", "eqsl=JA3QRP:pass3"})
         Environment.SetEnvironmentVariable("WEBKIT_STUB_SITES", "https://hrdlog.net=http://127.0.0.1:" & Port & "/hrdlog;https://www.eqsl.cc=http://127.0.0.1:" & Port & "/eqsl")
         Return True
@@ -22,7 +23,10 @@ Public Class SiteTests
                   "[HRDLOG]" & vbCrLf & "UserName_hrdlog=AB1CDE" & vbCrLf & "Password_hrdlog=" & hrdlogPassword & vbCrLf &
                   "[eQSL.cc]" & vbCrLf & "Callsign_eQSLcc_1=JA1XYZ" & vbCrLf & "Password_eQSLcc_1=pass1" & vbCrLf &
                   "Callsign_eQSLcc_2=JA2ABC" & vbCrLf & "Password_eQSLcc_2=pass2" & vbCrLf &
-                  "Callsign_eQSLcc_3=JA3QRP" & vbCrLf & "Password_eQSLcc_3=pass3" & vbCrLf)
+                  "Callsign_eQSLcc_3=JA3QRP" & vbCrLf & "Password_eQSLcc_3=pass3" & vbCrLf &
+                  "[ADIF]" & vbCrLf & "fileName_adi_hrdlog=" & WriteFile(dir, "hrd.adi", "<CALL:4>W1AW <EOR>" & vbLf & "<CALL:5>K1ABC <EOR>" & vbLf & "<CALL:6>JA1XYZ <EOR>" & vbLf) & vbCrLf &
+                  "fileName_adi_eQSLcc_1=" & WriteFile(dir, "one.adi", "<CALL:6>JA1XYZ <EOR>" & vbLf) & vbCrLf &
+                  "fileName_adi_eQSLcc_2=" & WriteFile(dir, "two.adi", "<CALL:6>JA2ABC <EOR>" & vbLf & "<CALL:6>JA2ABD <EOR>" & vbLf) & vbCrLf)
         Dim main As New Form1
         main.Show()
         Return main

@@ -64,14 +64,38 @@ Namespace Mono.WebKit
             Address = target
             page = Node.Parse(html, Me)
             Dim loaded As Node = page
-            host.BeginInvoke(New MethodInvoker(
+            ' A timer, not BeginInvoke, so that what the handlers throw reaches the message loop.
+            Dim later As New Timer With {.Interval = 1}
+            AddHandler later.Tick,
                 Sub()
-                    RaiseEvent LoadStarted(Me, New LoadStartedEventArgs(target, ""))
-                    RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(target))
-                    view.Text = loaded.Body.InnerText
-                    RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(target))
-                End Sub))
+                    later.Dispose()
+                    Show(target, loaded)
+                End Sub
+            later.Start()
         End Sub
+
+        ''' <summary>Raises the load events for a page that has been fetched, and shows its text.</summary>
+        Private Sub Show(url As String, loaded As Node)
+            RaiseEvent LoadStarted(Me, New LoadStartedEventArgs(url, ""))
+            RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(url))
+            view.Text = loaded.Body.InnerText
+            RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(url))
+        End Sub
+
+        ''' <summary>
+        ''' Asks for the file to upload in a modal window with the title of the browser's own, and gives
+        ''' the path typed into it once Enter is pressed, or Nothing where the window is closed.
+        ''' </summary>
+        Friend Function ChooseFile() As String
+            Using dialog As New Form With {.Text = "アップロードするファイルの選択", .Width = 600, .Height = 80}
+                Dim box As New TextBox With {.Dock = DockStyle.Top}
+                dialog.Controls.Add(box)
+                ' Mono's SendKeys delivers the typed characters after the Enter key, so the window
+                ' closes only once they have landed.
+                AddHandler box.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter Then dialog.BeginInvoke(New MethodInvoker(Sub() dialog.DialogResult = DialogResult.OK))
+                Return If(dialog.ShowDialog(host.FindForm()) = DialogResult.OK, box.Text, Nothing)
+            End Using
+        End Function
 
         ''' <summary>Submits form with its fields, the clicked button's among them, as a browser does.</summary>
         Friend Sub Submit(form As Node, clicked As Node)
@@ -163,11 +187,14 @@ Namespace Mono.WebKit
         End Sub
 
         ' Mono's control reloads the page whenever it is enabled or disabled, as around every modal
-        ' window; the page stays as it was fetched.
+        ' window, and has no document until the load finishes: the page is shown again at once, as
+        ' it was fetched.
         Public Sub Reload() Implements INavigation.Reload
+            If page IsNot Nothing Then Show(Address, page)
         End Sub
 
         Public Sub Reload(option1 As ReloadOption) Implements INavigation.Reload
+            Reload()
         End Sub
 
         Public Sub Unsupported() Implements INavigation.Home, INavigation.Stop

@@ -188,6 +188,9 @@ Namespace Mono.WebKit
                 browser.Submit(Me, Nothing)
             ElseIf method = "click" AndAlso Name = "a" AndAlso HasAttribute("href") Then
                 browser.Open(GetAttribute("href"))
+            ElseIf method = "click" AndAlso Name = "input" AndAlso type = "file" Then
+                Dim file As String = browser.ChooseFile()
+                If file IsNot Nothing Then SetAttribute("value", file)
             ElseIf method = "click" AndAlso form IsNot Nothing AndAlso
                    ((Name = "input" AndAlso (type = "submit" OrElse type = "image")) OrElse (Name = "button" AndAlso type <> "button" AndAlso type <> "reset")) Then
                 browser.Submit(form, Me)
