@@ -23,11 +23,11 @@ export WEBKIT_STUB_SITES="https://hrdlog.net=http://127.0.0.1:8790/hrdlog;https:
 
 if [ -z "${DISPLAY:-}" ]; then
     export DISPLAY=:57
-    if [ ! -e /tmp/.X57-lock ]; then
-        Xvfb "$DISPLAY" -screen 0 1400x900x24 >/dev/null 2>&1 &
-        sleep 1
-        openbox >/dev/null 2>&1 &
-    fi
+    # Where they already run on :57, the new ones stop at once.
+    Xvfb "$DISPLAY" -screen 0 1400x900x24 >/dev/null 2>&1 &
+    sleep 1
+    openbox >/dev/null 2>&1 &
+    sleep 1
 fi
 
 case "${1:-start}" in
