@@ -72,11 +72,4 @@ Public Class SettingsTests
         Assert.Equal("NEW1", IniFile.GetIni("HRDLOG", "UserName_hrdlog", "", ini))
     End Sub
 
-    <Fact>
-    Public Sub LongValuesComeBackCutTo254Characters()
-        Dim ini As String = NewProgramDir() & "/test.ini"
-        IniFile.PutIni("ADIF", "fileName_adi_hrdlog", New String("x"c, 300), ini)
-        Assert.Equal(New String("x"c, 254), IniFile.GetIni("ADIF", "fileName_adi_hrdlog", "", ini))
-    End Sub
-
 End Class

@@ -1,9 +1,10 @@
 ' Stand-in for the browser engine that Mono's WebBrowser control loads when
 ' MONO_BROWSER_ENGINE=webkit: the assembly mono-webkit (stubs/mono-webkit) makes its class
-' Mono.WebKit.WebBrowser from this one. It is no browser: it fetches pages over HTTP with cookies, parses their elements as far as Upload_adi's
-' Form1 reaches them, runs click and submit on them, and shows each page's text plainly in the
-' control. Addresses that start with a site named in WEBKIT_STUB_SITES ("https://site=http://
-' local/prefix;...") are fetched from the local address instead. Members that nothing reaches
+' Mono.WebKit.WebBrowser from this one. It is no browser: it fetches pages over HTTP with
+' cookies, parses their elements as far as Upload_adi's Form1 reaches them, runs click and submit
+' on them, and shows each page's text plainly in the control. Addresses that start with a site
+' named in WEBKIT_STUB_SITES ("https://site=http://local/prefix;...") are fetched from the local
+' address instead. Of the members that nothing reaches, properties give nothing and methods
 ' throw NotSupportedException.
 Namespace Mono.WebKit
 
