@@ -276,7 +276,7 @@ Public Class Form1
             ' The same control is reached by name with '$' separators and by id with '_'
             ' separators.
             .Document.All.GetElementsByName("ctl00$ContentPlaceHolder1$FileUpload2").Item(0).InvokeMember("click")
-            .Document.GetElementById("ctl00_ContentPlaceHolder1_FileUpload2").Focus()
+            .Document.GetElementById("ctl00_ContentPlaceHolder1_FileUpload2").InvokeMember("focus")
             Application.DoEvents()
 
 
@@ -294,7 +294,7 @@ Public Class Form1
                 Next i
             End If
 
-            .Document.GetElementById("ctl00_ContentPlaceHolder1_FileUpload2").Focus()
+            .Document.GetElementById("ctl00_ContentPlaceHolder1_FileUpload2").InvokeMember("focus")
             Application.DoEvents()
             .Document.All.GetElementsByName("ctl00$ContentPlaceHolder1$BtnUploadADIF").Item(0).InvokeMember("click")
 
@@ -479,7 +479,8 @@ Public Class Form1
 
             count_file_adif_rec_filename = fileName_adi
             count_file_adif_rec_sub()
-
+            Label1.Text = "Upload する ADIF ： " & fileName_adi & " : " & count_file_adif_rec & " 件"
+            Label1.Refresh()
         End If
 
     End Sub

@@ -36,6 +36,8 @@ Public Class MainWindowTests
 
             main.RadioButton2.Checked = True
             Assert.Equal("Upload する ADIF ： " & one & " : 1 件", main.Label1.Text)
+            main.RadioButton1.Checked = True
+            Assert.Equal("Upload する ADIF ： " & hrd & " : 3 件", main.Label1.Text)
         End Using
     End Sub
 
