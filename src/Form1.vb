@@ -114,9 +114,9 @@ Public Class Form1
             ' until a window with this caption exists.
             hwindow = FindWindowA(vbNullString, "アップロードするファイルの選択")
             If hwindow <> 0 Then
-                ' SendKeys goes to the active window, here the dialog. The full path is typed and
-                ' Enter confirms it.
-                SendKeys.Send(fileName_adi)
+                ' SendKeys goes to the active window, here the dialog. The full path is typed, with
+                ' the characters SendKeys reads as keys put in braces, and Enter confirms it.
+                SendKeys.Send(System.Text.RegularExpressions.Regex.Replace(fileName_adi, "[+^%~(){}]", "{$0}"))
                 SendKeys.Send("{ENTER}")
                 Timer2.Enabled = False
 

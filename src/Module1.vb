@@ -47,7 +47,7 @@ Module Module1
     Public Declare Function FindWindowA Lib "user32" _
         (<MarshalAs(UnmanagedType.LPStr)> ByVal cnm As String, _
          <MarshalAs(UnmanagedType.LPStr)> ByVal cap As String) As Long
-    Public Declare Function FindWindowW Lib "user32" _
+    Public Declare Unicode Function FindWindowW Lib "user32" _
         (ByVal cnm As String, _
          ByVal cap As String) As Long
 
@@ -56,7 +56,7 @@ Module Module1
          ByVal hchi As Long, _
          ByVal cnm As String, _
          ByVal cap As String) As Long
-    Public Declare Function FindWindowExW Lib "user32" _
+    Public Declare Unicode Function FindWindowExW Lib "user32" _
         (ByVal hpar As Long, _
          ByVal hchi As Long, _
          ByVal cnm As String, _
