@@ -283,13 +283,11 @@ Public Class Form1
             hwindow = FindWindowA(vbNullString, "アップロードするファイルの選択")
             If hwindow <> 0 Then
 
-                Dim s As String = fileName_adi
-
                 Dim i As Integer
-                For i = 1 To Len(s)
-                    ' &H102 is WM_CHAR; each character of the path is posted separately, only if
-                    ' the dialog is already open here.
-                    PostMessage(hwindow, &H102, AscW(Mid(s, i, 1)), 0&)
+                For i = 1 To Len(fileName_adi)
+                    ' Each character of the path is posted separately, only if the dialog is
+                    ' already open here.
+                    PostMessage(hwindow, WM_CHAR, AscW(Mid(fileName_adi, i, 1)), 0&)
 
                 Next i
             End If
