@@ -132,11 +132,6 @@ Public Class Form1
     ''' </summary>
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
 
-        Dim i As Integer = 0
-        Dim e1 As HtmlElement = Nothing
-        Dim name1 As String = ""
-
-
         '    UserName :
         '    Password :
 
