@@ -360,7 +360,7 @@ Public Class Form1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Link_web must equal exactly the strings the radio handlers assign; any other value makes
         ' the button do nothing.
-        If Link_web = "RDOLOG.net" Then
+        If Link_web = "HRDLOG.net" Then
             Button1_hrdlog_sub()
         ElseIf Link_web = "eQSL.cc" Then
             Button1_eQSLcc_sub()
@@ -405,7 +405,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        If Link_web = "RDOLOG.net" Then
+        If Link_web = "HRDLOG.net" Then
             Button2_hrdlog_sub()
         ElseIf Link_web = "eQSL.cc" Then
             Button2_eqslcc_sub()
@@ -413,7 +413,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        If Link_web = "RDOLOG.net" Then
+        If Link_web = "HRDLOG.net" Then
             Button4_hrdlog_sub()
         ElseIf Link_web = "eQSL.cc" Then
             Button4_eqslcc_sub()
@@ -451,7 +451,7 @@ Public Class Form1
     ''' login page is recognised.
     ''' </summary>
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
-        Link_web = "RDOLOG.net"
+        Link_web = "HRDLOG.net"
         web_flag_hrdlog = 0
         web_flag_eQSLcc = 10
 
