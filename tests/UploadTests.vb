@@ -26,6 +26,7 @@ Public Class UploadTests
             WaitUntil(Function() main.Button1.Enabled)
             Assert.Contains("hrd.adi: 3 records received for AB1CDE", Upload(main))
             Assert.Equal(File.ReadAllText(fileName_adi_hrdlog), File.ReadAllText(Path.Combine(SiteTests.Store, "hrdlog", "AB1CDE", "hrd.adi")))
+            Assert.Contains("User Name:", SiteTests.Loads(main, AddressOf main.Button4.PerformClick))
         End Using
     End Sub
 

@@ -91,7 +91,8 @@ Public Module Sites
                     Directory.CreateDirectory(folder)
                     IO.File.WriteAllBytes(Path.Combine(folder, Path.GetFileName(file.Key)), file.Value)
                     Dim records As Integer = Regex.Matches(Encoding.UTF8.GetString(file.Value), "<eor>", RegexOptions.IgnoreCase).Count
-                    html = "<p>" & WebUtility.HtmlEncode(Path.GetFileName(file.Key)) & ": " & records & " records received for " & account & "</p>"
+                    html = "<p>" & WebUtility.HtmlEncode(Path.GetFileName(file.Key)) & ": " & records & " records received for " & account & "</p>" &
+                           If(site = "hrdlog", "<a href=""Logout.aspx"">Logout</a>", "")
                 End If
             Case Else
                 context.Response.StatusCode = 404
